@@ -14,12 +14,12 @@ Public Class ClientEnvironments
 	Protected Shared _搭載プロセッサ数 As Integer
 	Protected Shared _refMachines() As String
 	Protected Shared _マシン数 As Integer
+	Protected Shared filename As String = "machines"
+	Protected Shared isLoaded As Boolean = False
 	''' <summary>
 	''' Creating this instance at type load reads the machine file up front.
 	''' </summary>
 	Private Shared instance As ClientEnvironments = New ClientEnvironments
-	Protected Shared filename As String = "machines"
-	Protected Shared isLoaded As Boolean = False
 
 	Public Shared ReadOnly Property 搭載プロセッサ数() As Integer
 		Get

@@ -33,6 +33,11 @@ Public Class ClientEnvironments
     End Property
 #End Region
 
+#Region "共有フィールド"
+    Protected Shared filename As String = "machines"
+    Protected Shared isLoaded As Boolean = False
+#End Region
+
 #Region "自身のインスタンスを提供"
     ''' <summary>
     ''' Creating this shared instance runs loadfile once, when the class is first used. If that
@@ -42,11 +47,6 @@ Public Class ClientEnvironments
     Private Sub New()
         loadfile()
     End Sub
-#End Region
-
-#Region "共有フィールド"
-    Protected Shared filename As String = "machines"
-    Protected Shared isLoaded As Boolean = False
 #End Region
 
 #Region "ヘルパー関数"
