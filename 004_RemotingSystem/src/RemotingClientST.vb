@@ -1,4 +1,4 @@
-Imports RemotingSystem.RemotingData
+Imports RemotingSystem
 Public Class RemotingClientST
     ''' <summary>
     ''' Error text and flag kept for one call.
