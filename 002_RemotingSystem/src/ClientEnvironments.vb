@@ -62,17 +62,17 @@ Public Class ClientEnvironments
 
 			Dim fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
 			Dim sr As StreamReader = New StreamReader(fs)
-			Dim context As String = sr.ReadToEnd
-			Dim Lines() As String = context.Split(ControlChars.Lf)
-			Dim i As IEnumerator = Lines.GetEnumerator
+			Dim content As String = sr.ReadToEnd
+			Dim Lines() As String = content.Split(ControlChars.Lf)
+			Dim enumerator As IEnumerator = Lines.GetEnumerator
 			Dim cur As String
 
 			' Sized for every line, so slots past the machine count stay empty when blank lines
 			' are skipped.
 			ReDim _refMachines(Lines.Length - 1)
 			_マシン数 = 0
-			While i.MoveNext
-				cur = CStr(i.Current)
+			While enumerator.MoveNext
+				cur = CStr(enumerator.Current)
 				Dim s() As String = cur.Split(ControlChars.Cr)
 				If s(0).Length > 0 Then				'データがある場合
 					_refMachines(_マシン数) = s(0)

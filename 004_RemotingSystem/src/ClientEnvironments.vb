@@ -43,7 +43,7 @@ Public Class ClientEnvironments
     ''' Creating this shared instance runs loadfile once, when the class is first used. If that
     ''' fails, isLoaded stays False and every property read tries the file again.
     ''' </summary>
-    Private Shared a As New ClientEnvironments
+    Private Shared instance As New ClientEnvironments
     Private Sub New()
         loadfile()
     End Sub
@@ -58,34 +58,33 @@ Public Class ClientEnvironments
 
 #Region "公開メソッド"
     Public Shared Function loadfile() As Boolean
-        Dim The_ret As Boolean = True
         Try
-            Dim fsDisp As New FileStream(filename, FileMode.Open, FileAccess.Read)
-            Dim srDisp As New StreamReader(fsDisp)
+            Dim fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
+            Dim sr As New StreamReader(fs)
 
-            Dim s As String = srDisp.ReadToEnd
-            Dim ss() As String 'の各行
-            Dim sss() As String 'の文節
+            Dim s As String = sr.ReadToEnd
+            Dim lines() As String 'の各行
+            Dim parts() As String 'の文節
             ' Lines are split on Lf and any trailing Cr is cut off, so Lf and CrLf files both
             ' work, and empty lines are skipped. Example: "a"+CrLf+"b"+CrLf gives three pieces,
             ' two hosts, and an array of three whose last slot stays Nothing.
-            ss = s.Split(ControlChars.Lf)
-            Dim ee As System.Collections.IEnumerator = ss.GetEnumerator
-            Dim ss2 As String
-            ReDim _refMachines(ss.Length - 1)
+            lines = s.Split(ControlChars.Lf)
+            Dim enumerator As System.Collections.IEnumerator = lines.GetEnumerator
+            Dim line As String
+            ReDim _refMachines(lines.Length - 1)
             _マシン数 = 0
-            While ee.MoveNext = The_ret
-                ss2 = ee.Current
-                sss = ss2.Split(ControlChars.Cr)
-                If sss(0).Length > 0 Then
-                    _refMachines(_マシン数) = sss(0)
+            While enumerator.MoveNext
+                line = enumerator.Current
+                parts = line.Split(ControlChars.Cr)
+                If parts(0).Length > 0 Then
+                    _refMachines(_マシン数) = parts(0)
                     _マシン数 += 1
                 End If
             End While
             _搭載プロセッサ数 = _マシン数 '各ホストには1プロセッサのみ
 
-            srDisp.Close()
-            fsDisp.Close()
+            sr.Close()
+            fs.Close()
 
             System.Diagnostics.Debug.WriteLine("マシン数=" & _マシン数.ToString)
 
