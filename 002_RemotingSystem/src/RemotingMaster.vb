@@ -24,7 +24,7 @@ Public Class RemotingMaster
 	''' <param name="NumOfProc">プロセッサの台数</param>
 	Public Function TestSC(ByVal NumOfProc As Integer) As String
 		Dim i As Integer
-		Dim bob As New RemotingClientSC
+		Dim client As New RemotingClientSC
 		Dim ans As String
 		'	入力、クライアントにしてみれば入力
 		Dim input(NumOfProc - 1) As A入力SC
@@ -33,7 +33,7 @@ Public Class RemotingMaster
 			input(i).index = i
 		Next i
 		'	出力、クライアントにしてみれば出力
-		Dim output() As A出力SC = bob.Exec(NumOfProc, input)
+		Dim output() As A出力SC = client.Exec(NumOfProc, input)
 
 		' Output order follows input index. An unset ans concatenates as empty text; with zero
 		' workers Nothing is returned.
@@ -46,12 +46,12 @@ Public Class RemotingMaster
 
 	Public Function TestST(ByVal NumOfProc As Integer) As String
 		Dim i, j As Integer
-		Dim bob As RemotingClientST = New RemotingClientST
+		Dim client As RemotingClientST = New RemotingClientST
 		'	初期値の設定
 		Dim n As Integer = 100
 		Dim d(n) As Double
-		' 101 values, 4000 to 4300 in steps of 3; the bound matches n.
-		For i = 0 To 100
+		' 101 values, 4000 to 4300 in steps of 3.
+		For i = 0 To n
 			d(i) = (i * 3.0) + 4000.0
 		Next i
 		Dim setup() As Boolean
@@ -59,7 +59,7 @@ Public Class RemotingMaster
 		Dim f As Aデータ = New Aデータ
 		f.Table = d
 		' The shared table is sent first, then each worker gets its own index.
-		setup = bob.Setup(NumOfProc, f)
+		setup = client.Setup(NumOfProc, f)
 		'	入力、クライアントにしてみれば入力
 		Dim input(NumOfProc - 1) As A入力ST
 		For j = 0 To NumOfProc - 1
@@ -68,7 +68,7 @@ Public Class RemotingMaster
 		Next j
 		'	出力、クライアントにしてみれば出力
 		Dim output() As A出力ST
-		output = bob.Exec(NumOfProc, input)
+		output = client.Exec(NumOfProc, input)
 
 		For j = 0 To NumOfProc - 1
 			ans += output(j).answer.ToString()

@@ -54,11 +54,11 @@ Public Class CalcTest
 
     <Fact>
     Public Sub AWorkerWhoseCallThrowsLeavesItsOutputEmpty()
-        Dim bob As New RemotingClientST
+        Dim client As New RemotingClientST
         Dim f As New Aデータ
         f.Table = {4000.0}
-        Assert.Equal({True, True}, bob.Setup(2, f))
-        Dim output() As A出力ST = bob.Exec(2, {New A入力ST With {.index = 0}, New A入力ST With {.index = 1}})
+        Assert.Equal({True, True}, client.Setup(2, f))
+        Dim output() As A出力ST = client.Exec(2, {New A入力ST With {.index = 0}, New A入力ST With {.index = 1}})
         Assert.Equal(4000.0, output(0).answer)
         Assert.Null(output(1))
     End Sub
