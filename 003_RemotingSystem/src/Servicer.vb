@@ -56,8 +56,6 @@ Public Class Servicer
 
     Protected Overrides Sub OnStart(ByVal args() As String)
 
-        Timer1.ToString()
-
         Dim channel As System.Runtime.Remoting.Channels.Tcp.TcpChannel
         Dim properties As System.Collections.IDictionary
         Dim provider As System.Runtime.Remoting.Channels.BinaryServerFormatterSinkProvider
